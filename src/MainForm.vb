@@ -1,0 +1,79 @@
+Public Class MainForm
+
+    Private Sub MainForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' DrawIshape shows image 0 for a compact section and image 1 for a non-compact one.
+        For Each col As Color In New Color() {Color.Green, Color.Red}
+            Dim bmp As New Bitmap(imlVerdict.ImageSize.Width, imlVerdict.ImageSize.Height)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(col)
+            End Using
+            imlVerdict.Images.Add(bmp)
+        Next
+        cmbCode.SelectedIndex = 1
+    End Sub
+
+    ''' <summary>
+    ''' Reads the boxes as numbers. The first one that is empty or not a number is named in a
+    ''' message, and Nothing is returned.
+    ''' </summary>
+    Private Function ReadValues(ParamArray boxes As TextBox()) As Double()
+        Dim values(boxes.Length - 1) As Double
+        For i As Integer = 0 To boxes.Length - 1
+            If Not IsNumeric(boxes(i).Text) Then
+                MessageBox.Show("مقدار " & CStr(boxes(i).Tag) & " عدد نیست", CStr(boxes(i).Tag), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                boxes(i).Focus()
+                Return Nothing
+            End If
+            values(i) = CDbl(boxes(i).Text)
+        Next
+        Return values
+    End Function
+
+    Private Sub btnCheck_Click(sender As Object, e As EventArgs) Handles btnCheck.Click
+        Dim v As Double() = ReadValues(txtH, txtB, txtTw, txtTf, txtE, txtFy, txtRy, txtCa)
+        If v Is Nothing Then Return
+
+        DrawIshape.Ca = v(7)
+        DrawIshape.IsSeismicCompactControled = chkSeismic.Checked
+        DrawIshape.IsSecialDuct = chkSpecial.Checked
+        ' A new instance for each section, because its flange and web flags only ever go False.
+        Dim section As New DrawIshape(v(0), v(1), v(2), v(3), v(4), v(5), v(6))
+
+        ' The report is written in front of one empty line: Mono's RichTextBox throws when the
+        ' selection colour is set on an empty last line after a right-aligned one.
+        rtbReport.Text = vbNewLine
+        rtbReport.SelectionStart = 0
+        If cmbCode.Text = "1401" Then
+            If DrawIshape.IsSecialDuct Then
+                section.control_SP_1401(rtbReport, picVerdict, imlVerdict)
+            Else
+                section.control_1401(rtbReport, picVerdict, imlVerdict)
+            End If
+        Else
+            If DrawIshape.IsSecialDuct Then
+                section.control_SP(rtbReport, picVerdict, imlVerdict)
+            Else
+                section.control(rtbReport, picVerdict, imlVerdict)
+            End If
+        End If
+        lblInertia.Text = "I = " & DrawIshape.InertiaMoment & " cm⁴"
+
+        ' Drawn into a bitmap shown as the Image, so the section stays on screen.
+        Dim bmp As New Bitmap(picSection.Width, picSection.Height)
+        picSection.Image = bmp
+        section.Draw(picSection, Graphics.FromImage(bmp))
+        picSection.Invalidate()
+    End Sub
+
+    Private Sub btnBox_Click(sender As Object, e As EventArgs) Handles btnBox.Click
+        Dim v As Double() = ReadValues(txtH, txtB, txtTw, txtTf)
+        If v Is Nothing Then Return
+
+        ' Box.Draw paints on the control itself, so the previous picture is taken away first.
+        picSection.Image = Nothing
+        picSection.Refresh()
+        Dim boxSection As New Box(v(0), v(1), v(2), v(3))
+        boxSection.Draw(picSection)
+    End Sub
+
+End Class
