@@ -48,6 +48,11 @@ Partial Class MainForm
         Me.rtbReport = New System.Windows.Forms.RichTextBox()
         Me.picSection = New System.Windows.Forms.PictureBox()
         Me.imlVerdict = New System.Windows.Forms.ImageList(Me.components)
+        Me.lstSections = New System.Windows.Forms.ListBox()
+        Me.btnSave = New System.Windows.Forms.Button()
+        Me.btnOpen = New System.Windows.Forms.Button()
+        Me.dlgSave = New System.Windows.Forms.SaveFileDialog()
+        Me.dlgOpen = New System.Windows.Forms.OpenFileDialog()
         CType(Me.picVerdict, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picSection, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -253,6 +258,26 @@ Partial Class MainForm
         '
         Me.imlVerdict.ImageSize = New System.Drawing.Size(48, 48)
         '
+        'lstSections
+        '
+        Me.lstSections.Location = New System.Drawing.Point(684, 424)
+        Me.lstSections.Name = "lstSections"
+        Me.lstSections.Size = New System.Drawing.Size(400, 170)
+        '
+        'btnSave
+        '
+        Me.btnSave.Location = New System.Drawing.Point(684, 602)
+        Me.btnSave.Name = "btnSave"
+        Me.btnSave.Size = New System.Drawing.Size(110, 30)
+        Me.btnSave.Text = "ذخیره"
+        '
+        'btnOpen
+        '
+        Me.btnOpen.Location = New System.Drawing.Point(802, 602)
+        Me.btnOpen.Name = "btnOpen"
+        Me.btnOpen.Size = New System.Drawing.Size(110, 30)
+        Me.btnOpen.Text = "باز کردن"
+        '
         'MainForm
         '
         Me.ClientSize = New System.Drawing.Size(1096, 644)
@@ -284,6 +309,9 @@ Partial Class MainForm
         Me.Controls.Add(Me.picVerdict)
         Me.Controls.Add(Me.rtbReport)
         Me.Controls.Add(Me.picSection)
+        Me.Controls.Add(Me.lstSections)
+        Me.Controls.Add(Me.btnSave)
+        Me.Controls.Add(Me.btnOpen)
         Me.Name = "MainForm"
         Me.Text = "تیرورق"
         CType(Me.picVerdict, System.ComponentModel.ISupportInitialize).EndInit()
@@ -322,5 +350,10 @@ Partial Class MainForm
     Friend WithEvents rtbReport As System.Windows.Forms.RichTextBox
     Friend WithEvents picSection As System.Windows.Forms.PictureBox
     Friend WithEvents imlVerdict As System.Windows.Forms.ImageList
+    Friend WithEvents lstSections As System.Windows.Forms.ListBox
+    Friend WithEvents btnSave As System.Windows.Forms.Button
+    Friend WithEvents btnOpen As System.Windows.Forms.Button
+    Friend WithEvents dlgSave As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents dlgOpen As System.Windows.Forms.OpenFileDialog
 
 End Class

@@ -63,6 +63,58 @@ Public Class MainForm
         picSection.Image = bmp
         section.Draw(picSection, Graphics.FromImage(bmp))
         picSection.Invalidate()
+
+        DrawIshape.MyCollection.Add(New IshapeClass With {
+            .Nam = txtName.Text, .h = v(0), .b = v(1), .tw = v(2), .tf = v(3), .E = v(4), .Fy = v(5), .Ca = v(7),
+            .I = DrawIshape.InertiaMoment, .IsCompacted = DrawIshape.IsCompacted,
+            .IsSecialDuct = DrawIshape.IsSecialDuct, .IsSeismicCompactControled = DrawIshape.IsSeismicCompactControled})
+        ShowSections()
+    End Sub
+
+    ''' <summary>Lists DrawIshape.MyCollection, so an item's index in the list is its index there.</summary>
+    Private Sub ShowSections()
+        lstSections.Items.Clear()
+        For Each item As IshapeClass In DrawIshape.MyCollection
+            lstSections.Items.Add(item.Nam & "   I = " & item.I & " cm⁴   " & If(item.IsCompacted, "فشرده", "غیرفشرده"))
+        Next
+    End Sub
+
+    Private Sub lstSections_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstSections.SelectedIndexChanged
+        If lstSections.SelectedIndex < 0 Then Return
+        Dim item As IshapeClass = DrawIshape.MyCollection(lstSections.SelectedIndex)
+        txtName.Text = item.Nam
+        txtH.Text = CStr(item.h)
+        txtB.Text = CStr(item.b)
+        txtTw.Text = CStr(item.tw)
+        txtTf.Text = CStr(item.tf)
+        txtE.Text = CStr(item.E)
+        txtFy.Text = CStr(item.Fy)
+        txtCa.Text = CStr(item.Ca)
+        chkSeismic.Checked = item.IsSeismicCompactControled
+        chkSpecial.Checked = item.IsSecialDuct
+    End Sub
+
+    Friend Sub SaveSections(fileName As String)
+        Using stream As IO.FileStream = IO.File.Create(fileName)
+            Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            formatter.Serialize(stream, DrawIshape.MyCollection)
+        End Using
+    End Sub
+
+    Friend Sub OpenSections(fileName As String)
+        Using stream As IO.FileStream = IO.File.OpenRead(fileName)
+            Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            DrawIshape.MyCollection = CType(formatter.Deserialize(stream), List(Of IshapeClass))
+        End Using
+        ShowSections()
+    End Sub
+
+    Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
+        If dlgSave.ShowDialog() = DialogResult.OK Then SaveSections(dlgSave.FileName)
+    End Sub
+
+    Private Sub btnOpen_Click(sender As Object, e As EventArgs) Handles btnOpen.Click
+        If dlgOpen.ShowDialog() = DialogResult.OK Then OpenSections(dlgOpen.FileName)
     End Sub
 
     Private Sub btnBox_Click(sender As Object, e As EventArgs) Handles btnBox.Click

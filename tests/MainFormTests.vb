@@ -169,4 +169,51 @@ Public Class MainFormTests
         Assert.Null(form.picVerdict.Image)
     End Sub
 
+    <Fact>
+    Public Sub CheckAddsTheSectionToTheCollectionAndTheList()
+        DrawIshape.MyCollection.Clear()
+        form.txtName.Text = "G1"
+        Fill("100", "30", "0.8", "1.5")
+        Check("1401", seismic:=True)
+        Dim item = DrawIshape.MyCollection.Single()
+        Assert.Equal("G1", item.Nam)
+        Assert.Equal(0.8, item.tw)
+        Assert.Equal(279162, item.I)
+        Assert.False(item.IsCompacted)
+        Assert.True(item.IsSeismicCompactControled)
+        Assert.Equal("G1   I = 279162 cm⁴   غیرفشرده", form.lstSections.Items.Cast(Of String)().Single())
+    End Sub
+
+    <Fact>
+    Public Sub SavedSectionsOpenAgainAndRefillTheFields()
+        DrawIshape.MyCollection.Clear()
+        form.txtName.Text = "G1"
+        Fill("60", "30", "2", "1.5")
+        Check("1401")
+        form.txtName.Text = "G2"
+        Fill("100", "30", "0.8", "1.5")
+        form.txtCa.Text = "0.2"
+        Check("1392", seismic:=True, special:=True)
+        Dim saved = form.lstSections.Items.Cast(Of String)().ToList()
+        Dim file = IO.Path.GetTempFileName()
+        Try
+            form.SaveSections(file)
+            DrawIshape.MyCollection = New List(Of IshapeClass)
+            form.OpenSections(file)
+        Finally
+            IO.File.Delete(file)
+        End Try
+        Assert.Equal(saved, form.lstSections.Items.Cast(Of String)().ToList())
+        Assert.True(DrawIshape.MyCollection(0).IsCompacted)
+
+        form.lstSections.SelectedIndex = 1
+        Assert.Equal("G2", form.txtName.Text)
+        Assert.Equal("0.8", form.txtTw.Text)
+        Assert.Equal("0.2", form.txtCa.Text)
+        Assert.True(form.chkSpecial.Checked)
+        form.lstSections.SelectedIndex = 0
+        Assert.Equal("60", form.txtH.Text)
+        Assert.False(form.chkSeismic.Checked)
+    End Sub
+
 End Class
