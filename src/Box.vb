@@ -56,6 +56,7 @@ Public Class Box
         Dim myLinearGradientBrush As LinearGradientBrush = New LinearGradientBrush( _
         PictureBox1.ClientRectangle, myColor1, myColor2, myMode)
         formGraphics.FillRectangle(myLinearGradientBrush, PictureBox1.ClientRectangle)
+        myLinearGradientBrush.Dispose()
 
         ' Fits the larger relative side into 60% of the box. For example, a 400x300 box with b=100
         ' and h=200 gives min(4, 1.5)*0.6 = 0.9, so b becomes 90 and h becomes 180.
@@ -117,10 +118,11 @@ Public Class Box
         Dim strSize As SizeF = formGraphics.MeasureString(CStr(Real_b), drawFont)
 
         Dim x As Single = CSng(b / 2 - (strSize.Width / 2))
-        Dim textY As Single = CSng(y - (strSize.Width) - (strSize.Height * 0.2))
+        Dim textY As Single = CSng(y - (strSize.Height) - (strSize.Height * 0.2))
 
         Dim drawFormat As New StringFormat
         formGraphics.DrawString(drawString, drawFont, drawBrush, x, textY, drawFormat)
+        drawFormat.Dispose()
 
         ' Draw H
         Dim myPenLeft As Pen = New Pen(Color.FromArgb(168, 0, 0), 5)
@@ -141,10 +143,11 @@ Public Class Box
 
         drawString = CStr(Real_h)
         Dim strSize11 As SizeF = formGraphics.MeasureString(CStr(Real_h), drawFont)
-        x = CSng(y - strSize11.Width - (strSize.Width * 0.2))
+        x = CSng(y - strSize11.Width - (strSize11.Width * 0.2))
         textY = CSng(h / 2 - (strSize11.Height / 2))
         drawFormat = New StringFormat
         formGraphics.DrawString(drawString, drawFont, drawBrush, x, textY, drawFormat)
+        drawFormat.Dispose()
 
         ' Draw tw
         Dim p111, p222 As New PointF
@@ -168,6 +171,7 @@ Public Class Box
         textY = CSng(h / 2 - (strSize1111.Height / 2))
         drawFormat = New StringFormat
         formGraphics.DrawString(drawString, drawFont, drawBrush, x, textY, drawFormat)
+        drawFormat.Dispose()
 
         ' Draw tf
         Dim p1111, p2222 As New PointF
@@ -192,6 +196,11 @@ Public Class Box
 
         drawFormat = New StringFormat
         formGraphics.DrawString(drawString, drawFont, drawBrush, x, textY, drawFormat)
+        drawFormat.Dispose()
+        myPenUp.Dispose()
+        myPenLeft.Dispose()
+        drawFont.Dispose()
+        drawBrush.Dispose()
     End Sub
 
 End Class

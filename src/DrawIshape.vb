@@ -214,11 +214,13 @@ Public Class DrawIshape
 
     ' Flange Brushes
     Private Sub FlangeBrush(ByVal col As Color)
+        If Flange_Brush IsNot Nothing Then Flange_Brush.Dispose()
         Flange_Brush = New HatchBrush(System.Drawing.Drawing2D.HatchStyle.Cross, Color.Black, col)
     End Sub
 
     ' Web Brushes
     Private Sub WebBrush(ByVal col As Color)
+        If Web_Brush IsNot Nothing Then Web_Brush.Dispose()
         Web_Brush = New HatchBrush(System.Drawing.Drawing2D.HatchStyle.Cross, Color.Black, col)
     End Sub
 
@@ -615,6 +617,7 @@ Public Class DrawIshape
             rect, ButtomColor, TopColor, gradientMode)
 
         formGraphics.FillRectangle(gradientBrush, PictureBox1.ClientRectangle)
+        gradientBrush.Dispose()
         ' The scale fits the section to the tighter of the two box directions and then keeps 55%
         ' of that, which leaves room around it for the dimension arrows and labels. Example: a 400
         ' x 300 box with b = 30 and h = 100 gives Min(13.33, 3) × 0.55 = 1.65, so the drawn b is
@@ -638,10 +641,11 @@ Public Class DrawIshape
         formGraphics.FillRectangle(Flange_Brush, New RectangleF(0, CSng(h - tf), CSng(b), CSng(tf))) 'Rec2
         formGraphics.FillRectangle(Web_Brush, New RectangleF(CSng(b / 2 - tw / 2), CSng(tf), CSng(tw), CSng(h - 2 * tf))) 'Reck3
 
-        ' Flange_Brush is disposed here, so one of the control methods must rebuild it before the
-        ' next Draw. The caller's Graphics is also disposed, and the caller must not use it
-        ' afterwards.
+        ' Flange_Brush and Web_Brush are disposed here, so one of the control methods must rebuild
+        ' them before the next Draw. The caller's Graphics is also disposed, and the caller must not
+        ' use it afterwards.
         Flange_Brush.Dispose()
+        Web_Brush.Dispose()
         formGraphics.Dispose()
     End Sub
     ''' <summary>
@@ -676,7 +680,7 @@ Public Class DrawIshape
         Dim h1 As SizeF = formGraphics.MeasureString("B : " & Real_b & " cm", myFont)
 
         Dim wid As Single = CSng(b / 2 - h1.Width / 2)
-        Dim high As Single = CSng(shift1 - h1.Width * 0.5)
+        Dim high As Single = CSng(shift1 - h1.Height * 0.5)
 
         ' Set format of string.
         Dim drawFormat As New StringFormat
@@ -766,6 +770,17 @@ Public Class DrawIshape
         ' Set format of string.
         Dim drawFormat7 As New StringFormat
         formGraphics.DrawString(st7, myFont, mybrush, wid7, high7, drawFormat7)
+        pen.Dispose()
+        pen2.Dispose()
+        pen3.Dispose()
+        pen4.Dispose()
+        myFont.Dispose()
+        mybrush.Dispose()
+        drawFormat.Dispose()
+        drawFormat2.Dispose()
+        drawFormat5.Dispose()
+        drawFormat6.Dispose()
+        drawFormat7.Dispose()
     End Sub
 
     ' Compact1401

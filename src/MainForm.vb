@@ -59,6 +59,7 @@ Public Class MainForm
         lblInertia.Text = "I = " & DrawIshape.InertiaMoment & " cm⁴"
 
         ' Drawn into a bitmap shown as the Image, so the section stays on screen.
+        If picSection.Image IsNot Nothing Then picSection.Image.Dispose()
         Dim bmp As New Bitmap(picSection.Width, picSection.Height)
         picSection.Image = bmp
         section.Draw(picSection, Graphics.FromImage(bmp))
@@ -122,6 +123,7 @@ Public Class MainForm
         If v Is Nothing Then Return
 
         ' Box.Draw paints on the control itself, so the previous picture is taken away first.
+        If picSection.Image IsNot Nothing Then picSection.Image.Dispose()
         picSection.Image = Nothing
         picSection.Refresh()
         Dim boxSection As New Box(v(0), v(1), v(2), v(3))
