@@ -413,18 +413,16 @@ Public Class DrawIshape
 
         ' 1
         Dim MS As String = " h / tw < 3.76 × sqrt(E/(Fy × Ry)) × (1-3.05 × Ca)" & vbNewLine
-        ' The printed limits are recomputed with the same expressions and rounding as EM2, Em1 and
-        ' DM. Any change to a coefficient must be made in both places.
-        Dim An As String = FM & " < " & Math.Round(3.76 * Math.Sqrt(E / (Fy * Ry)) * (1 - 3.05 * Ca), 3) & vbNewLine
-        Dim AnNot As String = FM & " ≮ " & Math.Round(3.76 * Math.Sqrt(E / (Fy * Ry)) * (1 - 3.05 * Ca), 3) & vbNewLine
+        Dim An As String = FM & " < " & EM2 & vbNewLine
+        Dim AnNot As String = FM & " ≮ " & EM2 & vbNewLine
         ' 2
         Dim MS2 As String = " h / tw < 2.61 × sqrt(E/(Fy × Ry)) × (1 - 0.49 × Ca)" & vbNewLine
-        Dim An2 As String = FM & " < " & Math.Round(2.61 * Math.Sqrt(E / (Fy * Ry)) * (1 - 0.49 * Ca), 3) & vbNewLine
-        Dim AnNot2 As String = FM & " ≮ " & Math.Round(2.61 * Math.Sqrt(E / (Fy * Ry)) * (1 - 0.49 * Ca), 3) & vbNewLine
+        Dim An2 As String = FM & " < " & Em1 & vbNewLine
+        Dim AnNot2 As String = FM & " ≮ " & Em1 & vbNewLine
         ' 3
         Dim MS3 As String = " h / tw < 1.56 × sqrt(E/(Fy × Ry))" & vbNewLine
-        Dim An3 As String = FM & " < " & Math.Round(1.56 * Math.Sqrt(E / (Fy * Ry)), 3) & vbNewLine
-        Dim AnNot3 As String = FM & " ≮ " & Math.Round(1.56 * Math.Sqrt(E / (Fy * Ry)), 3) & vbNewLine
+        Dim An3 As String = FM & " < " & DM & vbNewLine
+        Dim AnNot3 As String = FM & " ≮ " & DM & vbNewLine
         Dim msf, anf, annotf As String
         Dim numf As Double
         If Ca <= 0.113 Then
@@ -470,16 +468,16 @@ Public Class DrawIshape
 
         ' 1
         Dim MS As String = " h / tw < 3.76 × sqrt(E/Fy) × (1-2.75 × Ca)" & vbNewLine
-        Dim An As String = FM & " < " & Math.Round(3.76 * Math.Sqrt(E / (Fy)) * (1 - 2.75 * Ca), 3) & vbNewLine
-        Dim AnNot As String = FM & " ≮ " & Math.Round(3.76 * Math.Sqrt(E / (Fy)) * (1 - 2.75 * Ca), 3) & vbNewLine
+        Dim An As String = FM & " < " & EM2 & vbNewLine
+        Dim AnNot As String = FM & " ≮ " & EM2 & vbNewLine
         ' 2
         Dim MS2 As String = " h / tw < 1.12 × sqrt(E/Fy) × (2.33 - Ca)" & vbNewLine
-        Dim An2 As String = FM & " < " & Math.Round(1.12 * Math.Sqrt(E / (Fy)) * (2.33 - Ca), 3) & vbNewLine
-        Dim AnNot2 As String = FM & " ≮ " & Math.Round(1.12 * Math.Sqrt(E / (Fy)) * (2.33 - Ca), 3) & vbNewLine
+        Dim An2 As String = FM & " < " & Em1 & vbNewLine
+        Dim AnNot2 As String = FM & " ≮ " & Em1 & vbNewLine
         ' 3
         Dim MS3 As String = " h / tw < 1.49 × sqrt(E/Fy)" & vbNewLine
-        Dim An3 As String = FM & " < " & Math.Round(1.49 * Math.Sqrt(E / (Fy)), 3) & vbNewLine
-        Dim AnNot3 As String = FM & " ≮ " & Math.Round(1.49 * Math.Sqrt(E / (Fy)), 3) & vbNewLine
+        Dim An3 As String = FM & " < " & DM & vbNewLine
+        Dim AnNot3 As String = FM & " ≮ " & DM & vbNewLine
         Dim msf, anf, annotf As String
         Dim numf As Double
         If Ca <= 0.125 Then
