@@ -60,8 +60,8 @@ Public Class Box
 
         ' Fits the larger relative side into 60% of the box. For example, a 400x300 box with b=100
         ' and h=200 gives min(4, 1.5)*0.6 = 0.9, so b becomes 90 and h becomes 180.
-        Dim ratio As Double = Math.Min((((PictureBox1.Width) / b)), _
-            (((PictureBox1.Height) / h))) * 0.6
+        Dim ratio As Double = Math.Min(PictureBox1.Width / b, _
+            PictureBox1.Height / h) * 0.6
         ' From here on h, b, tw and tf hold pixel sizes. A later call computes its ratio from
         ' these scaled values.
         b *= ratio
@@ -118,7 +118,7 @@ Public Class Box
         Dim strSize As SizeF = formGraphics.MeasureString(CStr(Real_b), drawFont)
 
         Dim x As Single = CSng(b / 2 - (strSize.Width / 2))
-        Dim textY As Single = CSng(y - (strSize.Height) - (strSize.Height * 0.2))
+        Dim textY As Single = CSng(y - strSize.Height - (strSize.Height * 0.2))
 
         Dim drawFormat As New StringFormat
         formGraphics.DrawString(drawString, drawFont, drawBrush, x, textY, drawFormat)
@@ -153,7 +153,7 @@ Public Class Box
         Dim p111, p222 As New PointF
         ' The left arrow points at the inner face of the right wall. The right arrow points at the
         ' outer face.
-        p111.X = CSng((b - tw))
+        p111.X = CSng(b - tw)
         p111.Y = CSng(h / 2)
         p222.X = CSng(b - (b / 3))
         p222.Y = CSng(h / 2)
@@ -167,7 +167,7 @@ Public Class Box
 
         drawString = CStr(Real_tw)
         Dim strSize1111 As SizeF = formGraphics.MeasureString(CStr(Real_tw), drawFont)
-        x = CSng((b) - tw + (b / 3) + (strSize1111.Width / 2))
+        x = CSng(b - tw + (b / 3) + (strSize1111.Width / 2))
         textY = CSng(h / 2 - (strSize1111.Height / 2))
         drawFormat = New StringFormat
         formGraphics.DrawString(drawString, drawFont, drawBrush, x, textY, drawFormat)

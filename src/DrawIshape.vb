@@ -712,7 +712,7 @@ Public Class DrawIshape
         pen3.StartCap = LineCap.ArrowAnchor
         pen3.EndCap = LineCap.Flat
 
-        Dim Pa4 As New PointF(CSng(shift1), CSng(0))
+        Dim Pa4 As New PointF(CSng(shift1), 0)
         Dim Pb4 As New PointF(CSng(shift1), CSng(2 * h / 5))
 
         formGraphics.DrawLine(pen3, Pa4, Pb4)
