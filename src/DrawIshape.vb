@@ -620,15 +620,15 @@ Public Class DrawIshape
         ' of that, which leaves room around it for the dimension arrows and labels. Example: a 400
         ' x 300 box with b = 30 and h = 100 gives Min(13.33, 3) × 0.55 = 1.65, so the drawn b is
         ' 49.5 and the drawn h is 165.
-        Dim min As Double = Math.Min(PictureBox1.Width / b, PictureBox1.Height / h) * 0.55 ' % safty margine 
+        Dim ratio As Double = Math.Min(PictureBox1.Width / b, PictureBox1.Height / h) * 0.55 ' % safty margine 
 
         ' Scaling overwrites b, h, tf and tw in place, so call Draw only once per instance. A
         ' second call would scale the already scaled sizes again. The checks, the labels and
         ' CalcInertiaMoment read only the Real_ copies, so they keep the true dimensions.
-        b = b * min
-        h = h * min
-        tf = tf * min
-        tw = tw * min
+        b = b * ratio
+        h = h * ratio
+        tf = tf * ratio
+        tw = tw * ratio
         ' Create the translation transformation.
         formGraphics.TranslateTransform(CSng((PictureBox1.Width - b) / 2), CSng((PictureBox1.Height - h) / 2))
         ' Dimensions are drawn after the translation so they share the section's origin. They are
@@ -675,10 +675,10 @@ Public Class DrawIshape
         Dim st As String = "B : " & Real_b & " cm"
         Dim myFont As New Font("Cambria", 9, FontStyle.Bold)
         Dim mybrush As New SolidBrush(Color.Black)
-        Dim h1 As SizeF = formGraphics.MeasureString("B : " & Real_b & " cm", myFont)
+        Dim bLabelSize As SizeF = formGraphics.MeasureString("B : " & Real_b & " cm", myFont)
 
-        Dim wid As Single = CSng(b / 2 - h1.Width / 2)
-        Dim high As Single = CSng(shift1 - h1.Height * 0.5)
+        Dim wid As Single = CSng(b / 2 - bLabelSize.Width / 2)
+        Dim high As Single = CSng(shift1 - bLabelSize.Height * 0.5)
 
         ' Set format of string.
         Dim drawFormat As New StringFormat
@@ -698,10 +698,10 @@ Public Class DrawIshape
         formGraphics.DrawLine(pen2, Pc3, Pd3)
 
         Dim st2 As String = "h=" & Real_ht & " cm"
-        Dim h2 As SizeF = formGraphics.MeasureString(Real_ht & " cm", myFont)
+        Dim htLabelSize As SizeF = formGraphics.MeasureString(Real_ht & " cm", myFont)
 
-        Dim wid2 As Single = CSng(b - h2.Width * 0.2)
-        Dim high2 As Single = CSng(h / 2 - h2.Height / 2)
+        Dim wid2 As Single = CSng(b - htLabelSize.Width * 0.2)
+        Dim high2 As Single = CSng(h / 2 - htLabelSize.Height / 2)
 
         ' Set format of string.
         Dim drawFormat2 As New StringFormat
@@ -721,10 +721,10 @@ Public Class DrawIshape
         formGraphics.DrawLine(pen3, Pc4, Pd4)
 
         Dim st5 As String = "H=" & Real_h & " cm"
-        Dim h5 As SizeF = formGraphics.MeasureString(Real_h & " cm", myFont)
+        Dim hLabelSize As SizeF = formGraphics.MeasureString(Real_h & " cm", myFont)
 
-        Dim wid5 As Single = CSng(shift1 - h5.Width)
-        Dim high5 As Single = CSng(h / 2 - h5.Height / 2)
+        Dim wid5 As Single = CSng(shift1 - hLabelSize.Width)
+        Dim high5 As Single = CSng(h / 2 - hLabelSize.Height / 2)
 
         ' Set format of string.
         Dim drawFormat5 As New StringFormat
@@ -745,9 +745,9 @@ Public Class DrawIshape
         formGraphics.DrawLine(pen4, Pc6, Pd6)
 
         Dim st6 As String = Real_tw & " cm"
-        Dim h6 As SizeF = formGraphics.MeasureString(Real_tw & " cm", myFont)
-        Dim wid6 As Single = CSng(b - b / 5 - h6.Width / 2)
-        Dim high6 As Single = CSng(h / 2 - h6.Height)
+        Dim twLabelSize As SizeF = formGraphics.MeasureString(Real_tw & " cm", myFont)
+        Dim wid6 As Single = CSng(b - b / 5 - twLabelSize.Width / 2)
+        Dim high6 As Single = CSng(h / 2 - twLabelSize.Height)
         ' Set format of string.
         Dim drawFormat6 As New StringFormat
         formGraphics.DrawString(st6, myFont, mybrush, wid6, high6, drawFormat6)
@@ -762,9 +762,9 @@ Public Class DrawIshape
         formGraphics.DrawLine(pen4, Pc7, Pd7)
 
         Dim st7 As String = Real_tf & " cm"
-        Dim h7 As SizeF = formGraphics.MeasureString(Real_tf & " cm", myFont)
-        Dim wid7 As Single = CSng(b - b / 6 - h7.Width / 2)
-        Dim high7 As Single = CSng(h - tf + h / 5 + h7.Height / 2)
+        Dim tfLabelSize As SizeF = formGraphics.MeasureString(Real_tf & " cm", myFont)
+        Dim wid7 As Single = CSng(b - b / 6 - tfLabelSize.Width / 2)
+        Dim high7 As Single = CSng(h - tf + h / 5 + tfLabelSize.Height / 2)
         ' Set format of string.
         Dim drawFormat7 As New StringFormat
         formGraphics.DrawString(st7, myFont, mybrush, wid7, high7, drawFormat7)
