@@ -115,7 +115,7 @@ Public Class Box
         Dim drawFont As Font = New Font("Arial", 9, FontStyle.Bold)
         Dim drawBrush As SolidBrush = New SolidBrush(Color.White)
 
-        Dim strSize As SizeF = formGraphics.MeasureString(CStr(Real_b), drawFont)
+        Dim strSize As SizeF = formGraphics.MeasureString(drawString, drawFont)
 
         Dim x As Single = CSng(b / 2 - (strSize.Width / 2))
         Dim textY As Single = CSng(y - strSize.Height - (strSize.Height * 0.2))
@@ -142,7 +142,7 @@ Public Class Box
         formGraphics.DrawLine(myPenLeft, p33, p44)
 
         drawString = CStr(Real_h)
-        Dim strSize11 As SizeF = formGraphics.MeasureString(CStr(Real_h), drawFont)
+        Dim strSize11 As SizeF = formGraphics.MeasureString(drawString, drawFont)
         x = CSng(y - strSize11.Width - (strSize11.Width * 0.2))
         textY = CSng(h / 2 - (strSize11.Height / 2))
         drawFormat = New StringFormat
@@ -166,7 +166,7 @@ Public Class Box
         formGraphics.DrawLine(myPenUp, p333, p444)
 
         drawString = CStr(Real_tw)
-        Dim strSize1111 As SizeF = formGraphics.MeasureString(CStr(Real_tw), drawFont)
+        Dim strSize1111 As SizeF = formGraphics.MeasureString(drawString, drawFont)
         x = CSng(b - tw + (b / 3) + (strSize1111.Width / 2))
         textY = CSng(h / 2 - (strSize1111.Height / 2))
         drawFormat = New StringFormat
@@ -190,7 +190,7 @@ Public Class Box
         formGraphics.DrawLine(myPenUp, p3333, p4444)
 
         drawString = CStr(Real_tf)
-        Dim strSize22 As SizeF = formGraphics.MeasureString(CStr(Real_tf), drawFont)
+        Dim strSize22 As SizeF = formGraphics.MeasureString(drawString, drawFont)
         x = CSng(b / 2 - (strSize22.Width / 2))
         textY = CSng(h - tf + (h / 5) + (strSize22.Height / 2))
 

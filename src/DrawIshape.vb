@@ -675,7 +675,7 @@ Public Class DrawIshape
         Dim st As String = "B : " & Real_b & " cm"
         Dim myFont As New Font("Cambria", 9, FontStyle.Bold)
         Dim mybrush As New SolidBrush(Color.Black)
-        Dim bLabelSize As SizeF = formGraphics.MeasureString("B : " & Real_b & " cm", myFont)
+        Dim bLabelSize As SizeF = formGraphics.MeasureString(st, myFont)
 
         Dim wid As Single = CSng(b / 2 - bLabelSize.Width / 2)
         Dim high As Single = CSng(shift1 - bLabelSize.Height * 0.5)
@@ -745,7 +745,7 @@ Public Class DrawIshape
         formGraphics.DrawLine(pen4, Pc6, Pd6)
 
         Dim st6 As String = Real_tw & " cm"
-        Dim twLabelSize As SizeF = formGraphics.MeasureString(Real_tw & " cm", myFont)
+        Dim twLabelSize As SizeF = formGraphics.MeasureString(st6, myFont)
         Dim wid6 As Single = CSng(b - b / 5 - twLabelSize.Width / 2)
         Dim high6 As Single = CSng(h / 2 - twLabelSize.Height)
         ' Set format of string.
@@ -762,7 +762,7 @@ Public Class DrawIshape
         formGraphics.DrawLine(pen4, Pc7, Pd7)
 
         Dim st7 As String = Real_tf & " cm"
-        Dim tfLabelSize As SizeF = formGraphics.MeasureString(Real_tf & " cm", myFont)
+        Dim tfLabelSize As SizeF = formGraphics.MeasureString(st7, myFont)
         Dim wid7 As Single = CSng(b - b / 6 - tfLabelSize.Width / 2)
         Dim high7 As Single = CSng(h - tf + h / 5 + tfLabelSize.Height / 2)
         ' Set format of string.
