@@ -115,10 +115,10 @@ Public Class Box
         Dim drawFont As Font = New Font("Arial", 9, FontStyle.Bold)
         Dim drawBrush As SolidBrush = New SolidBrush(Color.White)
 
-        Dim strSize As SizeF = formGraphics.MeasureString(drawString, drawFont)
+        Dim bLabelSize As SizeF = formGraphics.MeasureString(drawString, drawFont)
 
-        Dim x As Single = CSng(b / 2 - (strSize.Width / 2))
-        Dim textY As Single = CSng(y - strSize.Height - (strSize.Height * 0.2))
+        Dim x As Single = CSng(b / 2 - (bLabelSize.Width / 2))
+        Dim textY As Single = CSng(y - bLabelSize.Height - (bLabelSize.Height * 0.2))
 
         Dim drawFormat As New StringFormat
         formGraphics.DrawString(drawString, drawFont, drawBrush, x, textY, drawFormat)
@@ -142,9 +142,9 @@ Public Class Box
         formGraphics.DrawLine(myPenLeft, p33, p44)
 
         drawString = CStr(Real_h)
-        Dim strSize11 As SizeF = formGraphics.MeasureString(drawString, drawFont)
-        x = CSng(y - strSize11.Width - (strSize11.Width * 0.2))
-        textY = CSng(h / 2 - (strSize11.Height / 2))
+        Dim hLabelSize As SizeF = formGraphics.MeasureString(drawString, drawFont)
+        x = CSng(y - hLabelSize.Width - (hLabelSize.Width * 0.2))
+        textY = CSng(h / 2 - (hLabelSize.Height / 2))
         drawFormat = New StringFormat
         formGraphics.DrawString(drawString, drawFont, drawBrush, x, textY, drawFormat)
         drawFormat.Dispose()
@@ -166,9 +166,9 @@ Public Class Box
         formGraphics.DrawLine(myPenUp, p333, p444)
 
         drawString = CStr(Real_tw)
-        Dim strSize1111 As SizeF = formGraphics.MeasureString(drawString, drawFont)
-        x = CSng(b - tw + (b / 3) + (strSize1111.Width / 2))
-        textY = CSng(h / 2 - (strSize1111.Height / 2))
+        Dim twLabelSize As SizeF = formGraphics.MeasureString(drawString, drawFont)
+        x = CSng(b - tw + (b / 3) + (twLabelSize.Width / 2))
+        textY = CSng(h / 2 - (twLabelSize.Height / 2))
         drawFormat = New StringFormat
         formGraphics.DrawString(drawString, drawFont, drawBrush, x, textY, drawFormat)
         drawFormat.Dispose()
@@ -190,9 +190,9 @@ Public Class Box
         formGraphics.DrawLine(myPenUp, p3333, p4444)
 
         drawString = CStr(Real_tf)
-        Dim strSize22 As SizeF = formGraphics.MeasureString(drawString, drawFont)
-        x = CSng(b / 2 - (strSize22.Width / 2))
-        textY = CSng(h - tf + (h / 5) + (strSize22.Height / 2))
+        Dim tfLabelSize As SizeF = formGraphics.MeasureString(drawString, drawFont)
+        x = CSng(b / 2 - (tfLabelSize.Width / 2))
+        textY = CSng(h - tf + (h / 5) + (tfLabelSize.Height / 2))
 
         drawFormat = New StringFormat
         formGraphics.DrawString(drawString, drawFont, drawBrush, x, textY, drawFormat)
